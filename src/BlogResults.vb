@@ -1,8 +1,7 @@
 Imports System.Runtime.Serialization
 
 ''' <summary>
-''' Results of a blog reply. VideoData inherits this class, so any member added here also
-''' applies to video results.
+''' Results of a blog reply; Nothing when the reply has no results array.
 ''' </summary>
 <DataContract()> Public Class BlogData
     Inherits Data
@@ -26,7 +25,7 @@ Imports System.Runtime.Serialization
 End Class
 
 ''' <summary>
-''' Blog reply. VideoResponse inherits it, so video replies also expose Data as BlogData.
+''' Blog reply; ParseJSON selects this type for SearchType.Blog.
 ''' </summary>
 <DataContract()> Public Class BlogResponse
     Inherits Response
@@ -50,7 +49,7 @@ End Class
 End Class
 
 ''' <summary>
-''' One blog item, also used for each video result.
+''' One blog item.
 ''' </summary>
 <DataContract()> Public Class BlogResult
     Inherits Result

@@ -27,17 +27,6 @@ Imports System.Runtime.Serialization
 End Class
 
 ''' <summary>
-''' Video replies share the blog shape; their results come back as BlogResult.
-''' </summary>
-<DataContract()> Public Class VideoData
-    Inherits BlogData
-End Class
-
-<DataContract()> Public Class VideoResponse
-    Inherits BlogResponse
-End Class
-
-''' <summary>
 ''' Same flow as WebSearch. Scoring is sent lower-cased, and only when set.
 ''' </summary>
 Public Class VideoSearch
