@@ -63,7 +63,7 @@ Public MustInherit Class Search
             Case Else : tail = "web"
         End Select
 
-        Dim u As New UriBuilder("http://ajax.googleapis.com/ajax/services/search/" & tail)
+        Dim u As New UriBuilder(My.Settings.ServiceUrl & tail)
 
         'create query string parameters
         Dim q As New StringBuilder()

@@ -13,6 +13,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://ajax.googleapis.com/ajax/services/search/")>  _
+        Public ReadOnly Property ServiceUrl() As String
+            Get
+                Return CType(Me("ServiceUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
