@@ -17,9 +17,9 @@ Public Class BookSearch
     Public Overloads Function Execute() As BookResponse
         Dim additional_query As New System.Text.StringBuilder
         If Me.OnlyFullBooks Then
-            ' CInt(True) is -1 in Visual Basic, so this sends "&as_brr=-1"; when false the
-            ' parameter is left off.
-            additional_query.Append("&as_brr=" & Uri.EscapeDataString(CStr(CInt(Me.OnlyFullBooks))))
+            ' Convert.ToInt32(True) is 1 (CInt(True) would be -1), so this sends "&as_brr=1"; when
+            ' false the parameter is left off.
+            additional_query.Append("&as_brr=" & Uri.EscapeDataString(CStr(Convert.ToInt32(Me.OnlyFullBooks))))
         End If
         If Not String.IsNullOrEmpty(Me.Library) Then
             ' Lowercased before escaping, so "Harvard" is sent as "&as_list=harvard".

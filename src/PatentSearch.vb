@@ -22,14 +22,14 @@ Public Class PatentSearch
     ''' </summary>
     Public Overloads Function Execute() As PatentResponse
         Dim additional_query As New System.Text.StringBuilder
-        ' CInt(True) is -1 in Visual Basic, so a set flag sends "-1"; a false flag sends
-        ' nothing.
+        ' Convert.ToInt32(True) is 1 (CInt(True) would be -1), so a set flag sends "1"; a false
+        ' flag sends nothing.
         If Me.OnlyIssuedPatents Then
-            additional_query.Append("&as_psrg=" & Uri.EscapeDataString(CStr(CInt(Me.OnlyIssuedPatents))))
+            additional_query.Append("&as_psrg=" & Uri.EscapeDataString(CStr(Convert.ToInt32(Me.OnlyIssuedPatents))))
         End If
         ' Independent of the issued flag; both parameters are sent when both are True.
         If Me.OnlyFiledPatents Then
-            additional_query.Append("&as_psra=" & Uri.EscapeDataString(CStr(CInt(Me.OnlyFiledPatents))))
+            additional_query.Append("&as_psra=" & Uri.EscapeDataString(CStr(Convert.ToInt32(Me.OnlyFiledPatents))))
         End If
         If Not String.IsNullOrEmpty(Me.Scoring) Then
             ' Lowercased, so "D" goes out as "&scoring=d".

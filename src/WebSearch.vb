@@ -33,7 +33,7 @@ Public Class WebSearch
         End If
 
         If Not String.IsNullOrEmpty(CustomSearchEngineUrl) Then
-            q.Append("&cref=" & Uri.EscapeDataString(CustomSearchEngineUrl.ToLower))
+            q.Append("&cref=" & Uri.EscapeDataString(CustomSearchEngineUrl))
         End If
 
         ' "moderate" is not sent; any other level is sent lower-cased.

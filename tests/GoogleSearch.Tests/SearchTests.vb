@@ -26,6 +26,10 @@ Public Class SearchTests
 
         Dim uk As WebResponse = New WebSearch With {.Country = "uk"}.Execute("garden")
         Assert.Equal({"Vegetable garden planner", "Garden tools reviewed", "Night garden photos"}, uk.Data.Results.Select(Function(r) r.TitleNoFormatting))
+
+        Dim engine As String = "http://cse.example.com/Engines/Garden.xml"
+        Call New WebSearch With {.CustomSearchEngineUrl = engine}.Execute("garden")
+        Assert.EndsWith("&cref=" & Uri.EscapeDataString(engine), _Service.LastRequest)
     End Sub
 
     <Fact>
