@@ -31,9 +31,8 @@ Public Class NewsSearch
     ''' </summary>
     Public Overloads Function Execute() As NewsResponse
         Dim additional_query As New System.Text.StringBuilder
-        ' Passed as the last argument to the base Execute; it stays True unless a QuoteId is
-        ' given.
-        Dim debug As Boolean = True
+        ' A QuoteId finds stories on its own, so only then may the query be empty.
+        Dim queryRequired As Boolean = True
 
         ' "r" in any case is the default order and is not sent; "D" goes out as "&scoring=d".
         If Not String.IsNullOrEmpty(Me.ResultOrder) AndAlso Not String.Equals(Me.ResultOrder.ToLower, "r") Then
@@ -45,7 +44,7 @@ Public Class NewsSearch
         End If
         If Not String.IsNullOrEmpty(Me.QuoteId) Then
             additional_query.Append("&qsid=" & Uri.EscapeDataString(Me.QuoteId))
-            debug = False
+            queryRequired = False
         End If
         If Not String.IsNullOrEmpty(Me.Topic) Then
             additional_query.Append("&topic=" & Uri.EscapeDataString(Me.Topic.ToLower))
@@ -55,7 +54,7 @@ Public Class NewsSearch
             additional_query.Append("&ned=" & Uri.EscapeDataString(Me.Edition.ToLower))
         End If
 
-        Return Execute(SearchType.News, additional_query.ToString, debug)
+        Return Execute(SearchType.News, additional_query.ToString, queryRequired)
     End Function
 
     Public Overloads Function Execute(ByVal searchQuery As String) As NewsResponse
