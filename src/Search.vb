@@ -101,25 +101,25 @@ Public MustInherit Class Search
         Return u.Uri.ToString()
     End Function
     Private Function ParseJSON(input As String, kind As SearchType) As Response
-        Dim t As DataContractJsonSerializer
+        Dim serializer As DataContractJsonSerializer
 
         Select Case kind
-            Case SearchType.Web : t = New DataContractJsonSerializer(GetType(WebResponse))
-            Case SearchType.Local : t = New DataContractJsonSerializer(GetType(LocalResponse))
-            Case SearchType.Video : t = New DataContractJsonSerializer(GetType(VideoResponse))
-            Case SearchType.Blog : t = New DataContractJsonSerializer(GetType(BlogResponse))
-            Case SearchType.News : t = New DataContractJsonSerializer(GetType(NewsResponse))
-            Case SearchType.Book : t = New DataContractJsonSerializer(GetType(BookResponse))
-            Case SearchType.Image : t = New DataContractJsonSerializer(GetType(ImageResponse))
-            Case SearchType.Patent : t = New DataContractJsonSerializer(GetType(PatentResponse))
-            Case Else : t = New DataContractJsonSerializer(GetType(WebResponse))
+            Case SearchType.Web : serializer = New DataContractJsonSerializer(GetType(WebResponse))
+            Case SearchType.Local : serializer = New DataContractJsonSerializer(GetType(LocalResponse))
+            Case SearchType.Video : serializer = New DataContractJsonSerializer(GetType(VideoResponse))
+            Case SearchType.Blog : serializer = New DataContractJsonSerializer(GetType(BlogResponse))
+            Case SearchType.News : serializer = New DataContractJsonSerializer(GetType(NewsResponse))
+            Case SearchType.Book : serializer = New DataContractJsonSerializer(GetType(BookResponse))
+            Case SearchType.Image : serializer = New DataContractJsonSerializer(GetType(ImageResponse))
+            Case SearchType.Patent : serializer = New DataContractJsonSerializer(GetType(PatentResponse))
+            Case Else : serializer = New DataContractJsonSerializer(GetType(WebResponse))
         End Select
 
         ' The reply string is turned back into UTF-16 bytes, an encoding the JSON reader
         ' detects on its own.
         Using ms As New MemoryStream(Encoding.Unicode.GetBytes(input))
             ' Every response type inherits Response, so this cast holds for each kind.
-            Return CType(t.ReadObject(ms), Response)
+            Return CType(serializer.ReadObject(ms), Response)
         End Using
     End Function
 #End Region
@@ -135,8 +135,7 @@ Public MustInherit Class Search
 
         Dim rsp As String = String.Empty
         Using client As New HttpClient
-            Dim u As String = String.Concat(GetSearchServiceUrl(searchType), queryString)
-            rsp = client.Get(New Uri(u)).Content.ReadAsString()
+            rsp = client.Get(New Uri(GetSearchServiceUrl(searchType) & queryString)).Content.ReadAsString()
         End Using
 
         Dim searchResponse As Response = ParseJSON(rsp, searchType)
