@@ -1,6 +1,6 @@
 ''' <summary>
-''' One test a search job, run as a caller would against the search-service stand-in, then the
-''' rules that every job rests on.
+''' Each kind of search, paging and a failed reply, run as a caller would against the
+''' search-service stand-in, then how every search builds its request.
 ''' </summary>
 Public Class SearchTests
     Implements IClassFixture(Of ServiceFixture)
@@ -11,7 +11,7 @@ Public Class SearchTests
         _Service = service
     End Sub
 
-#Region " Jobs "
+#Region " Searches "
     <Fact>
     Public Sub EmptyQueryReturnsNothing()
         Assert.Null(New WebSearch().Execute(""))
@@ -123,7 +123,7 @@ Public Class SearchTests
     End Sub
 #End Region
 
-#Region " Rules "
+#Region " Requests "
     <Fact>
     Public Sub DefaultsAreLeftOutOtherValuesSentLowerCasedAndQueryWhole()
         Dim query As String = "c++ & c# 100% a/b ?x=1"
